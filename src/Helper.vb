@@ -63,8 +63,7 @@ Public Class Helper
     Public Function CreateSplashFromFile(fname As String, splashDirectory As String) As String
         Dim splashPath As String = String.Empty
 
-        Dim parts As String() = Split(fname, "\")
-        Dim splashName As String = parts(parts.Length - 1)
+        Dim splashName As String = Path.GetFileName(fname)
 
         'shrink
         Dim bmp2 As Image = New Bitmap(fname)
@@ -102,7 +101,7 @@ Public Class Helper
         bmp2 = Nothing
 
         ' An earlier output with the same name in splashDirectory is overwritten.
-        splashPath = splashDirectory & "\" & CleanNameForSave(splashName) & ".png"
+        splashPath = Path.Combine(splashDirectory, CleanNameForSave(splashName) & ".png")
         bmp.Save(splashPath, System.Drawing.Imaging.ImageFormat.Png)
 
         bmp.Dispose()
