@@ -542,7 +542,7 @@ Public Class CustomScreen
         Call DoBrowseImport()
     End Sub
 
-    Private Sub chkmultiEnabled_CheckStateChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles chkmultiEnabled.CheckStateChanged
+    Private Sub chkmultiEnabled_CheckStateChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles chkmultiEnabled.CheckedChanged
         Dim helper As New Helper(dpi)
         ' Enabling multi screen reads both timeouts from the registry. Equal stored values are
         ' replaced by 50 and 12000.
@@ -691,7 +691,7 @@ Public Class CustomScreen
     ''' <summary>
     ''' Only the checked case is handled. Turning IO Mode off leaves chkmultiEnabled as it is.
     ''' </summary>
-    Private Sub chkIOMode_CheckStateChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles chkIOMode.CheckStateChanged
+    Private Sub chkIOMode_CheckStateChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles chkIOMode.CheckedChanged
         If chkIOMode.Checked Then
             ' Unchecking raises chkmultiEnabled_CheckStateChanged, which disables all the splash 1
             ' and splash 2 controls.

@@ -133,7 +133,7 @@ Public Class SplScrnRndStg
   ''' mnuCancel and the error path of btnBrowseSpecific), so those callers also add or remove the
   ''' startup shortcut. Unchecking restores doRandom1 only; doMulti is left unchanged.
   ''' </summary>
-  Private Sub chkSingle_CheckStateChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles chkSingle.CheckStateChanged
+  Private Sub chkSingle_CheckStateChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles chkSingle.CheckedChanged
     If chkSingle.Checked = True Then
       doMulti = False
       doRandom1 = False
