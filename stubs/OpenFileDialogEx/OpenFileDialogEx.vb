@@ -9,17 +9,14 @@ Public Class OpenFileDialogEx
     Public Text As String = String.Empty, Filter As String = "*.*", FileName As String = String.Empty, Folder As String = String.Empty
     Private ReadOnly pickFolder As Boolean
 
-    ''' <summary>
-    ''' True picks a folder, otherwise a file. The folder dialog opens at the current folder,
-    ''' where the phone's folders stand here.
-    ''' </summary>
+    ''' <summary>True picks a folder, otherwise a file.</summary>
     Public Sub New(Optional ByVal pickFolder As Boolean = False)
         Me.pickFolder = pickFolder
     End Sub
 
     Public Function ShowDialog() As DialogResult
         If pickFolder Then
-            Using dlg As New FolderBrowserDialog With {.Description = Text, .SelectedPath = System.IO.Directory.GetCurrentDirectory()}
+            Using dlg As New FolderBrowserDialog With {.Description = Text}
                 ShowDialog = dlg.ShowDialog()
                 Folder = dlg.SelectedPath
             End Using
