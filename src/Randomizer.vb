@@ -95,7 +95,7 @@ Namespace Global.Randomizer
 
         Public Sub ReplaceDefault(ByVal currentSplash As String, ByVal splashDirectory As String)
             KeepDefault(KeptDefault(splashDirectory))
-            File.Copy(currentSplash, SCREEN_PATH, True)
+            If currentSplash <> SCREEN_PATH Then File.Copy(currentSplash, SCREEN_PATH, True)
         End Sub
 
         Public Sub AddRange(ByRef list() As String, ByVal items() As String)

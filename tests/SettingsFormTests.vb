@@ -63,16 +63,23 @@ Public Class SettingsFormTests
     End Sub
 
     <Fact>
-    Public Sub ReplaceDefaultKeepsTheOriginalOnlyWhenConfirmed()
+    Public Sub ReplaceDefaultKeepsTheOriginalAndTakesTheShownPictureWhenConfirmed()
         Dim phone As New Phone()
         Phone.Picture(Path.Combine(Phone.SPLASHES, "red.png"), 240, 320, Color.Red)
         Using form As Global.SplScrnRndStg.SplScrnRndStg = Phone.Start()
-            Phone.Click(form, "btnRandom")
             Phone.Reply(DialogResult.Cancel)
             Phone.Click(form, "btnReplace")
             Assert.False(File.Exists(Kept))
             Assert.Contains(Phone.Messages, Function(m) m IsNot Nothing AndAlso m.Contains("'welcomehead.96.png'"))
 
+            Phone.Click(form, "btnRandom")
+            Phone.Reply(DialogResult.OK)
+            Phone.Click(form, "btnReplace")
+            Assert.Equal(Color.Gray.ToArgb(), Phone.Middle(Kept).ToArgb())
+            Assert.Equal(Color.Red.ToArgb(), Phone.Middle(Phone.SCREEN_PATH).ToArgb())
+
+            ' With the default shown, nothing is put in its place and the first copy stays.
+            Phone.Click(form, "btnReset")
             Phone.Reply(DialogResult.OK)
             Phone.Click(form, "btnReplace")
             Assert.Equal(Color.Gray.ToArgb(), Phone.Middle(Kept).ToArgb())
