@@ -22,7 +22,8 @@ Public Class OpenFileDialogEx
             End Using
         Else
             ' The phone control takes a bare pattern such as "*.*"; Windows Forms wants "name|pattern".
-            Using dlg As New OpenFileDialog With {.Title = Text, .Filter = Filter & "|" & Filter}
+            ' It opens in the current folder, the phone's root here.
+            Using dlg As New OpenFileDialog With {.Title = Text, .Filter = Filter & "|" & Filter, .InitialDirectory = System.IO.Directory.GetCurrentDirectory()}
                 ShowDialog = dlg.ShowDialog()
                 FileName = dlg.FileName
             End Using
