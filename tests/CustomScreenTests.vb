@@ -3,14 +3,10 @@ Imports Microsoft.Win32
 
 ''' <summary>The jobs of Import/Multi..., opened from the settings form as the program opens it.</summary>
 Public Class CustomScreenTests
-    ''' <summary>Opens Import/Multi... from a new settings form, runs act in it, then presses Done.</summary>
+    ''' <summary>Opens Import/Multi... from a new settings form, as Phone.Custom does.</summary>
     Private Shared Function WithCustomScreen(act As Action(Of Form)) As Global.SplScrnRndStg.SplScrnRndStg
         Dim form As Global.SplScrnRndStg.SplScrnRndStg = Phone.Start()
-        Phone.Answer("CustomScreen", Sub(custom)
-                                         act(custom)
-                                         Phone.Menu(custom)
-                                     End Sub)
-        Phone.Click(form, "btnCustom")
+        Phone.Custom(form, act)
         Return form
     End Function
 

@@ -115,6 +115,15 @@ Public Class Phone
         t.Start()
     End Sub
 
+    ''' <summary>Opens Import/Multi... from the settings form, runs act in it, then presses Done.</summary>
+    Public Shared Sub Custom(form As Form, act As Action(Of Form))
+        Answer("CustomScreen", Sub(custom)
+                                   act(custom)
+                                   Menu(custom)
+                               End Sub)
+        Click(form, "btnCustom")
+    End Sub
+
     ''' <summary>Answers a message box, keeping its text in Messages.</summary>
     Public Shared Sub Reply(result As DialogResult)
         Answer("MessageBoxForm", Sub(box)

@@ -45,11 +45,7 @@ Public Class SettingsFormTests
         Dim phone As New Phone()
         Phone.Picture(Path.Combine(Phone.SPLASHES, "red.png"), 240, 320, Color.Red)
         Using form As Global.SplScrnRndStg.SplScrnRndStg = Phone.Start()
-            Phone.Answer("CustomScreen", Sub(custom)
-                                             Phone.Find(Of CheckBox)(custom, "chkIOMode").Checked = True
-                                             Phone.Menu(custom)
-                                         End Sub)
-            Phone.Click(form, "btnCustom")
+            Phone.Custom(form, Sub(custom) Phone.Find(Of CheckBox)(custom, "chkIOMode").Checked = True)
             Phone.Click(form, "btnRandom")
             Assert.Equal(Color.Red.ToArgb(), Phone.Middle(Phone.SCREEN_PATH).ToArgb())
             Assert.Equal(Color.Gray.ToArgb(), Phone.Middle(Kept).ToArgb())
