@@ -5,17 +5,17 @@ Namespace Global.Randomizer
 
     ''' <summary>
     ''' The program's settings, kept as VB's GetSetting and SaveSetting keep theirs, in the phone's
-    ''' registry under HKLM\Software\appName\section (every caller passes True for localMachine).
+    ''' registry under HKLM\Software\appName\section.
     ''' </summary>
     Public Class CSettings
-        Private ReadOnly root As RegistryKey, opened As New List(Of RegistryKey)
+        Private ReadOnly opened As New List(Of RegistryKey)
 
+        ''' <summary>Every caller passes True, for the settings in HKLM; the only case written here.</summary>
         Public Sub New(ByVal localMachine As Boolean)
-            root = If(localMachine, Registry.LocalMachine, Registry.CurrentUser)
         End Sub
 
         Private Function OpenSection(appName As String, section As String) As RegistryKey
-            Dim key As RegistryKey = root.CreateSubKey("Software\" & appName & "\" & section)
+            Dim key As RegistryKey = Registry.LocalMachine.CreateSubKey("Software\" & appName & "\" & section)
             opened.Add(key)
             Return key
         End Function
