@@ -11,7 +11,7 @@ Public Class CustomScreenTests
     End Function
 
     <Fact>
-    Public Sub OpensWithThreeTabsAndTheHelpTextScrolls()
+    Public Sub OpensWithThreeTabsHelpThatScrollsAndHelpMessages()
         Dim phone As New Phone()
         Dim tabs As Integer, help As String = Nothing, moved As Integer
         WithCustomScreen(Sub(custom)
@@ -21,7 +21,13 @@ Public Class CustomScreenTests
                              Dim top As Integer = text.Top
                              Phone.Find(Of VScrollBar)(custom, "VScrollBar1").Value = 30
                              moved = top - text.Top
+                             For Each link As String In {"lblHelp", "lnkLblIO"}
+                                 Phone.Reply(DialogResult.OK)
+                                 Phone.Raise(custom, link)
+                             Next
                          End Sub).Dispose()
+        Assert.Contains(Phone.Messages, Function(m) m IsNot Nothing AndAlso m.StartsWith("Choose a file/folder below"))
+        Assert.Contains(Phone.Messages, Function(m) m IsNot Nothing AndAlso m.StartsWith("IO Mode replaces the actual default"))
         Assert.Equal(3, tabs)
         Assert.Contains("Enable Multi Screen", help)
         Assert.Equal(30, moved)
