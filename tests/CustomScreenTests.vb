@@ -1,5 +1,4 @@
 Imports System.IO
-Imports Microsoft.Win32
 
 ''' <summary>The jobs of Import/Multi..., opened from the settings form as the program opens it.</summary>
 Public Class CustomScreenTests
@@ -26,8 +25,8 @@ Public Class CustomScreenTests
                                  Phone.Raise(custom, link)
                              Next
                          End Sub).Dispose()
-        Assert.Contains(Phone.Messages, Function(m) m IsNot Nothing AndAlso m.StartsWith("Choose a file/folder below"))
-        Assert.Contains(Phone.Messages, Function(m) m IsNot Nothing AndAlso m.StartsWith("IO Mode replaces the actual default"))
+        Assert.Contains(Phone.Messages, Function(m) m.StartsWith("Choose a file/folder below"))
+        Assert.Contains(Phone.Messages, Function(m) m.StartsWith("IO Mode replaces the actual default"))
         Assert.Equal(3, tabs)
         Assert.Contains("Enable Multi Screen", help)
         Assert.Equal(30, moved)
@@ -69,7 +68,7 @@ Public Class CustomScreenTests
                              Phone.Click(custom, "btnGo")
                              status = Phone.Find(Of Label)(custom, "lblStatus").Text
                          End Sub).Dispose()
-        Assert.Contains(Phone.Messages, Function(m) m IsNot Nothing AndAlso m.StartsWith("Please browse for a file or folder"))
+        Assert.Contains(Phone.Messages, Function(m) m.StartsWith("Please browse for a file or folder"))
         Assert.Equal("Files successfully scaled and imported", status)
         Assert.True(File.Exists(Path.Combine(Phone.SPLASHES, "a.png")))
         Assert.True(File.Exists(Path.Combine(Phone.SPLASHES, "b.png")))

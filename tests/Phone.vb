@@ -128,7 +128,7 @@ Public Class Phone
     Public Shared Sub Reply(result As DialogResult)
         Answer("MessageBoxForm", Sub(box)
                                      For Each field As FieldInfo In box.GetType().GetFields(HIDDEN)
-                                         If field.FieldType Is GetType(String) Then Messages.Add(CStr(field.GetValue(box)))
+                                         If field.FieldType Is GetType(String) AndAlso field.GetValue(box) IsNot Nothing Then Messages.Add(CStr(field.GetValue(box)))
                                      Next
                                      box.DialogResult = result
                                  End Sub)

@@ -66,7 +66,7 @@ Public Class SettingsFormTests
             Phone.Reply(DialogResult.Cancel)
             Phone.Click(form, "btnReplace")
             Assert.False(File.Exists(Kept))
-            Assert.Contains(Phone.Messages, Function(m) m IsNot Nothing AndAlso m.Contains("'welcomehead.96.png'"))
+            Assert.Contains(Phone.Messages, Function(m) m.Contains("'welcomehead.96.png'"))
 
             Phone.Click(form, "btnRandom")
             Phone.Reply(DialogResult.OK)
@@ -131,7 +131,7 @@ Public Class SettingsFormTests
             Phone.PickFile("notes.txt")
             Phone.Reply(DialogResult.OK)
             Phone.Click(form, "btnBrowseSpecific")
-            Assert.Contains(Phone.Messages, Function(m) m IsNot Nothing AndAlso m.StartsWith("Invalid file type selected"))
+            Assert.Contains(Phone.Messages, Function(m) m.StartsWith("Invalid file type selected"))
             Assert.Equal(Phone.SCREEN_PATH, specific.Text)
             Assert.Equal(Color.Gray.ToArgb(), Phone.Shown(form, "picNextBoot").ToArgb())
         End Using
@@ -143,7 +143,7 @@ Public Class SettingsFormTests
         Using form As Global.SplScrnRndStg.SplScrnRndStg = Phone.Start()
             Phone.Reply(DialogResult.OK)
             Phone.Raise(form, "lnklblAbout")
-            Assert.Contains(Phone.Messages, Function(m) m IsNot Nothing AndAlso m.StartsWith("Splash Screen Randomizer v") AndAlso m.EndsWith("IOMode=False"))
+            Assert.Contains(Phone.Messages, Function(m) m.StartsWith("Splash Screen Randomizer v") AndAlso m.EndsWith("IOMode=False"))
         End Using
     End Sub
 End Class
