@@ -61,8 +61,8 @@ Namespace Global.Randomizer
         End Sub
 
         ''' <summary>
-        ''' In IO mode the registry stays as it is: the original default is kept in the splash folder
-        ''' the first time, and asking for SCREEN_PATH itself puts that original back.
+        ''' In IO mode the original default is kept in the splash folder the first time, asking for
+        ''' SCREEN_PATH itself puts that original back, and both registry values name SCREEN_PATH.
         ''' </summary>
         Public Sub SetRegFileValue(ByVal path As String, ByVal keyName As String, ByVal ioMode As Boolean)
             If ioMode Then
@@ -73,6 +73,7 @@ Namespace Global.Randomizer
                 ElseIf File.Exists(original) Then
                     File.Copy(original, SCREEN_PATH, True)
                 End If
+                Call New SplScrnRndStg.Helper(dpi).ReSetSplashValues(ioMode)
             Else
                 ' The same key name as Helper's, so both read and write one cached key.
                 Using key As RegistryKey = Registry.LocalMachine.CreateSubKey("Software\\Microsoft\\Splash Screen")

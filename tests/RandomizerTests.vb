@@ -44,7 +44,7 @@ Public Class RandomizerTests
         rnd.SetSplashValues("blue.png", True)
         Assert.Equal(Color.Blue.ToArgb(), Phone.Middle(Phone.SCREEN_PATH).ToArgb())
         Assert.Equal(Color.Gray.ToArgb(), Phone.Middle(kept).ToArgb())
-        Assert.Null(Phone.RegValue("MSBitmap"))
+        Assert.Equal(Phone.SCREEN_PATH, Phone.RegValue("MSBitmap"))
     End Sub
 
     <Fact>
