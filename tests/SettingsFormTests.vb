@@ -140,6 +140,23 @@ Public Class SettingsFormTests
     End Sub
 
     <Fact>
+    Public Sub ResizeLaysBothFormsOutForThePortraitScreen()
+        Dim phone As New Phone()
+        Dim area As Rectangle = Screen.PrimaryScreen.WorkingArea, helpWidth As Integer, scrollWidth As Integer
+        Using form As Global.SplScrnRndStg.SplScrnRndStg = Phone.Start()
+            form.Size = New Size(300, 400)
+            Assert.Equal("Next Boot -->", Phone.Find(Of Label)(form, "lblNextBoot").Text)
+            Assert.Equal(CInt(Math.Floor(area.Width * 0.4)), Phone.Find(Of Button)(form, "btnRandom").Width)
+            Phone.Custom(form, Sub(custom)
+                                   custom.Size = New Size(400, 500)
+                                   helpWidth = Phone.Find(Of Label)(custom, "lblHelpText").Width
+                                   scrollWidth = Phone.Find(Of VScrollBar)(custom, "VScrollBar1").Width
+                               End Sub)
+        End Using
+        Assert.Equal(area.Width - scrollWidth, helpWidth)
+    End Sub
+
+    <Fact>
     Public Sub AboutNamesTheVersionAndIOMode()
         Dim phone As New Phone()
         Using form As Global.SplScrnRndStg.SplScrnRndStg = Phone.Start()
