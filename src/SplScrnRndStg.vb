@@ -339,8 +339,10 @@ Public Class SplScrnRndStg
     SaveSettings()
     Me.DialogResult = Windows.Forms.DialogResult.OK
     setHelper = Nothing
-    bmpNew.Dispose()
-    bmpNew = Nothing
+    If Not bmpNew Is Nothing Then
+      bmpNew.Dispose()
+      bmpNew = Nothing
+    End If
     Me.Close()
   End Sub
 

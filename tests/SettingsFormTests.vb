@@ -109,6 +109,12 @@ Public Class SettingsFormTests
             Assert.Equal(Path.GetFullPath("pics"), Phone.Find(Of TextBox)(form, "txtPath").Text)
             Assert.True(Phone.Find(Of CheckBox)(form, "chkSingle").Checked)
         End Using
+        ' With no default splash file there is no preview, and Save still closes the form.
+        File.Delete(Phone.SCREEN_PATH)
+        Using form As Global.SplScrnRndStg.SplScrnRndStg = Phone.Start()
+            Phone.Menu(form)
+            Assert.True(form.IsDisposed)
+        End Using
     End Sub
 
     <Fact>
