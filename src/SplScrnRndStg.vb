@@ -234,10 +234,10 @@ Public Class SplScrnRndStg
             doMulti = False
             doRandom1 = False
           Catch ex As Exception
-            txtSplashSpecific.Text = ex.Message
             doMulti = False
             doRandom1 = True
             chkSingle.Checked = False
+            txtSplashSpecific.Text = ex.Message
           End Try
         Case System.Windows.Forms.DialogResult.Cancel
       End Select
