@@ -9,7 +9,7 @@ Public Class Helper
         Dim destRect As New Rectangle With {.Size = New Size(dest.Width, dest.Height)}
         Using g As Graphics = Graphics.FromImage(dest)
             ' Black fill shows in the bands the scaled picture leaves uncovered.
-            g.FillRectangle(New SolidBrush(Color.Black), destRect)
+            g.FillRectangle(Brushes.Black, destRect)
             Dim srcRect As New Rectangle With {.Width = src.Width, .Height = src.Height}
             ' VB "/" divides as floating point, so the ratio is not truncated to a whole number.
             Dim srcAspectRatio As Single = (src.Width / src.Height)
@@ -102,10 +102,12 @@ Public Class Helper
 
         ' An earlier output with the same name in splashDirectory is overwritten.
         splashPath = Path.Combine(splashDirectory, CleanNameForSave(splashName) & ".png")
-        bmp.Save(splashPath, System.Drawing.Imaging.ImageFormat.Png)
-
-        bmp.Dispose()
-        bmp = Nothing
+        Try
+            bmp.Save(splashPath, System.Drawing.Imaging.ImageFormat.Png)
+        Finally
+            bmp.Dispose()
+            bmp = Nothing
+        End Try
         Return splashPath
     End Function
 
@@ -115,6 +117,7 @@ Public Class Helper
         Dim key As RegistryKey = Registry.LocalMachine.CreateSubKey("Software\\Microsoft\\Splash Screen")
 
         Dim readValue As String = CType(key.GetValue(keyname), String)
+        key.Close()
         key = Nothing
         Return readValue
     End Function
