@@ -86,9 +86,9 @@ Public Class CustomScreen
                 If Not strFiles Is Nothing Then
                     If Not strFiles.Length <= 0 Then
 
-                        ' This is a plain string comparison, so the same folder written
-                        ' differently is not caught.
-                        If txtFile.Text <> splashDir Then
+                        ' The folder the files were listed from is compared as a plain string,
+                        ' so the same folder written differently is not caught.
+                        If Path.GetDirectoryName(strFiles(0)) <> splashDir Then
 
                             lblStatus.Text = "[Please Wait] Importing Files"
                             Try
