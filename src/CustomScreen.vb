@@ -70,7 +70,11 @@ Public Class CustomScreen
                     If IsPic(fil) Then
                         lblStatus.Text = "Importing File..."
                         Dim h As New Helper(dpi)
-                        lblStatus.Text = "File @" & h.CreateSplashFromFile(fil, splashDir)
+                        Try
+                            lblStatus.Text = "File @" & h.CreateSplashFromFile(fil, splashDir)
+                        Catch ex As Exception
+                            lblStatus.Text = "Error:" & ex.Message
+                        End Try
                     Else
                         MsgBox("Only Image files may be imported(*.png,*.jpg,*.bmp,*.gif,*.tif)")
 

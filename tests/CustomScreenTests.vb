@@ -36,13 +36,19 @@ Public Class CustomScreenTests
     Public Sub ImportFileLeavesALetterboxedPngInTheSplashFolder()
         Dim phone As New Phone()
         Phone.Picture("photo.jpg", 100, 400, Color.Red)
-        Dim status As String = Nothing
+        Dim status As String = Nothing, missing As String = Nothing
         WithCustomScreen(Sub(custom)
                              Phone.PickFile("photo.jpg")
                              Phone.Click(custom, "btnBrowse")
+                             ' With no splash folder the import fails and says so.
+                             Directory.Delete(Phone.SPLASHES, True)
+                             Phone.Click(custom, "btnGo")
+                             missing = Phone.Find(Of Label)(custom, "lblStatus").Text
+                             Directory.CreateDirectory(Phone.SPLASHES)
                              Phone.Click(custom, "btnGo")
                              status = Phone.Find(Of Label)(custom, "lblStatus").Text
                          End Sub).Dispose()
+        Assert.StartsWith("Error:", missing)
         Dim saved As String = Path.Combine(Phone.SPLASHES, "photo.png")
         Assert.Equal("File @" & saved, status)
         Using bmp As New Bitmap(saved)
