@@ -95,6 +95,7 @@ Namespace Global.Randomizer
         End Sub
 
         Public Sub ReplaceDefault(ByVal currentSplash As String, ByVal splashDirectory As String)
+            Directory.CreateDirectory(splashDirectory)
             KeepDefault(KeptDefault(splashDirectory))
             If currentSplash <> SCREEN_PATH Then File.Copy(currentSplash, SCREEN_PATH, True)
         End Sub

@@ -82,6 +82,12 @@ Public Class SettingsFormTests
             Phone.Click(form, "btnReplace")
             Assert.Equal(Color.Gray.ToArgb(), Phone.Middle(Kept).ToArgb())
             Assert.Equal(Color.Red.ToArgb(), Phone.Middle(Phone.SCREEN_PATH).ToArgb())
+
+            ' With no splash folder, one is made to keep the default in.
+            Directory.Delete(Phone.SPLASHES, True)
+            Phone.Reply(DialogResult.OK)
+            Phone.Click(form, "btnReplace")
+            Assert.Equal(Color.Red.ToArgb(), Phone.Middle(Kept).ToArgb())
         End Using
     End Sub
 
