@@ -114,7 +114,7 @@ Public Class Helper
     Public Function ReadRegFileValue(keyname As String) As String
         'read path to boot.img
         'XDA thread says to look in HIVE-LOCAL_MACHINE-SOFTWARE-Microsoft-Splash Screen
-        Dim key As RegistryKey = Registry.LocalMachine.CreateSubKey("Software\\Microsoft\\Splash Screen")
+        Dim key As RegistryKey = Registry.LocalMachine.CreateSubKey("Software\Microsoft\Splash Screen")
 
         Dim readValue As String = CType(key.GetValue(keyname), String)
         key.Close()
@@ -124,7 +124,7 @@ Public Class Helper
 
     Public Function ReSetSplashValues(ioMode As Boolean) As String
         'Set registry location of splash image
-        Dim key As RegistryKey = Registry.LocalMachine.CreateSubKey("Software\\Microsoft\\Splash Screen")
+        Dim key As RegistryKey = Registry.LocalMachine.CreateSubKey("Software\Microsoft\Splash Screen")
         key.SetValue("MSBitmap", SCREEN_PATH)
         key.SetValue("CarrierBitmap", SCREEN_PATH)
         Dim setIt As String = key.GetValue("MSBitmap")
@@ -136,7 +136,7 @@ Public Class Helper
     Public Function ReadRegTimeout(keyname As String) As String
         'read path to boot.img
         'XDA thread says to look in HIVE-LOCAL_MACHINE-SOFTWARE-Microsoft-Splash Screen
-        Dim key As RegistryKey = Registry.LocalMachine.CreateSubKey("Software\\Microsoft\\Splash Screen")
+        Dim key As RegistryKey = Registry.LocalMachine.CreateSubKey("Software\Microsoft\Splash Screen")
         Dim readValue As String = CType(key.GetValue(keyname), String)
         key.Close()
         key = Nothing
@@ -145,7 +145,7 @@ Public Class Helper
 
     Public Function SetRegTimeout(value As Integer, keyname As String) As String
         If IsNumeric(value) Then
-            Using key As RegistryKey = Registry.LocalMachine.CreateSubKey("Software\\Microsoft\\Splash Screen")
+            Using key As RegistryKey = Registry.LocalMachine.CreateSubKey("Software\Microsoft\Splash Screen")
                 key.SetValue(keyname, value)
                 ' The value is stored as a DWORD, so it is read back as an Integer and converted
                 ' to its digit string.
@@ -160,7 +160,7 @@ Public Class Helper
     Public Function SetSplashTimeouts(value As Integer) As String
         If IsNumeric(value) Then
             'Set registry location of splash image
-            Dim key As RegistryKey = Registry.LocalMachine.CreateSubKey("Software\\Microsoft\\Splash Screen")
+            Dim key As RegistryKey = Registry.LocalMachine.CreateSubKey("Software\Microsoft\Splash Screen")
             ' Both timeouts always get the same value.
             key.SetValue("MSTimeout", value)
             key.SetValue("CarrierTimeout", value)
@@ -175,7 +175,7 @@ Public Class Helper
 
     Public Function ReSetSplashTimeouts() As String
         'Set registry location of splash image
-        Dim key As RegistryKey = Registry.LocalMachine.CreateSubKey("Software\\Microsoft\\Splash Screen")
+        Dim key As RegistryKey = Registry.LocalMachine.CreateSubKey("Software\Microsoft\Splash Screen")
         key.SetValue("MSTimeout", 30000)
         key.SetValue("CarrierTimeout", 30000)
         Dim setIt As String = key.GetValue("MSTimeout")

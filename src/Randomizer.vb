@@ -76,7 +76,7 @@ Namespace Global.Randomizer
                 Call New SplScrnRndStg.Helper(dpi).ReSetSplashValues(ioMode)
             Else
                 ' The same key name as Helper's, so both read and write one cached key.
-                Using key As RegistryKey = Registry.LocalMachine.CreateSubKey("Software\\Microsoft\\Splash Screen")
+                Using key As RegistryKey = Registry.LocalMachine.CreateSubKey("Software\Microsoft\Splash Screen")
                     key.SetValue(keyName, path)
                 End Using
             End If

@@ -7,7 +7,7 @@ Imports Microsoft.Win32
 ''' program started in it, and the answers that the tests give to its dialogs.
 ''' </summary>
 Public Class Phone
-    Public Const SCREEN_PATH As String = "\Windows\welcomehead.96.png", SPLASHES As String = "\My Documents\Splashes", SPLASH_KEY As String = "Software\\Microsoft\\Splash Screen"
+    Public Const SCREEN_PATH As String = "\Windows\welcomehead.96.png", SPLASHES As String = "\My Documents\Splashes", SPLASH_KEY As String = "Software\Microsoft\Splash Screen"
     Private Shared ReadOnly root As String = Path.Combine(Path.GetTempPath(), "splscrn-tests-" & Guid.NewGuid().ToString("N"))
     Private Const HIDDEN As BindingFlags = BindingFlags.NonPublic Or BindingFlags.Instance
     Public Shared Messages As New List(Of String)
