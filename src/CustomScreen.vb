@@ -40,7 +40,7 @@ Public Class CustomScreen
 
             ' Disposed in Finally so the Graphics object is released even if reading DpiX throws.
             If Not gr Is Nothing Then
-                CType(gr, IDisposable).Dispose()
+                gr.Dispose()
             End If
         End Try
 
@@ -162,8 +162,7 @@ Public Class CustomScreen
         helper = Nothing
         ' The defaults used when nothing is stored are multi screen off and both randomize options
         ' on.
-        Dim s As Randomizer.CSettings = New Randomizer.CSettings(True)
-        With s
+        With New Randomizer.CSettings(True)
             ' Setting Checked here raises chkmultiEnabled_CheckStateChanged when the value
             ' changes, which re-reads both timeouts and can overwrite the values loaded above. If
             ' the two stored timeouts are equal, it sets them to 50 and 12000.
@@ -173,7 +172,6 @@ Public Class CustomScreen
 
             .Done()
         End With
-        s = Nothing
         lblStatus.Text = "Choose a file/folder to import with these tools. To save the selected image(s) to your splashes folder press 'Import'"
         ' Set last, so layout runs only after the settings above are in the controls.
         loaded = True
@@ -452,11 +450,11 @@ Public Class CustomScreen
                 bmpNew = New Bitmap(picCustom.Width, picCustom.Height)
             End If
             Dim h As New Helper(dpi)
-            h.ScaleBitmap(bmpNew, CType(picImg, Bitmap))
+            h.ScaleBitmap(bmpNew, picImg)
             h = Nothing
 
 
-            picCustom.Image = CType(bmpNew, Image)
+            picCustom.Image = bmpNew
             ' The source can be disposed here because the picture box shows bmpNew, not picImg.
             picImg.Dispose()
             picImg = Nothing
@@ -627,9 +625,7 @@ Public Class CustomScreen
                             ' Other image formats are first converted into the splash folder, and
                             ' the path of the new file is the one registered.
                             Case ".jpg", ".jpeg", ".gif", ".tif"
-                                Dim h As Helper = New Helper(dpi)
-                                f = h.CreateSplashFromFile(fd.FileName, splashDir)
-                                h = Nothing
+                                f = helper.CreateSplashFromFile(fd.FileName, splashDir)
                                 If carrier Then
                                     r.SetRegFileValue(f, "CarrierBitmap", False)
                                 Else
