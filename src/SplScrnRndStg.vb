@@ -187,15 +187,15 @@ Public Class SplScrnRndStg
     Using openFileDlg As New OpenFileDialogEx
       openFileDlg.Text = "Choose a File"
       openFileDlg.Filter = "*.*"
-      Dim ext As String = String.Empty
+      Dim splashFile As String = String.Empty
       Select Case openFileDlg.ShowDialog()
         Case System.Windows.Forms.DialogResult.OK
-          ext = openFileDlg.FileName
+          splashFile = openFileDlg.FileName
           Try
-            Select Case hlp.CheckFile(ext).ToLower
+            Select Case hlp.CheckFile(splashFile).ToLower
               Case ".png", ".bmp"
-                rnd.SetSplashValues(ext, doIOMode)
-                txtSplashSpecific.Text = ext
+                rnd.SetSplashValues(splashFile, doIOMode)
+                txtSplashSpecific.Text = splashFile
                 doMulti = False
                 doRandom1 = False
                 hlp.ReSetSplashTimeouts()
@@ -204,10 +204,10 @@ Public Class SplScrnRndStg
                 ' splashDirectory. btnBrowse and GetSettings keep both equal.
                 If Directory.Exists(txtPath.Text) Then
                   With New Helper(dpi)
-                    ext = .CreateSplashFromFile(openFileDlg.FileName, splashDirectory)
+                    splashFile = .CreateSplashFromFile(openFileDlg.FileName, splashDirectory)
                   End With
-                  rnd.SetSplashValues(ext, doIOMode)
-                  txtSplashSpecific.Text = ext
+                  rnd.SetSplashValues(splashFile, doIOMode)
+                  txtSplashSpecific.Text = splashFile
                   doMulti = False
                   doRandom1 = False
                   hlp.ReSetSplashTimeouts()
