@@ -227,28 +227,28 @@ Public Class CustomScreen
                     ControlSpacing = 20
             End Select
 
-            Dim lblw As Integer = picCustom.Right + 10
+            Dim lblLeft As Integer = picCustom.Right + 10
 
-            Dim lblH As Integer = Math.Floor(height * 0.4)
+            Dim lblWidth As Integer = Math.Floor(height * 0.4)
 
-            lblHelp.Location = New Point(lblw, 8)
-            lblHelp.Size = New Size(lblH, ControlSpacing)
+            lblHelp.Location = New Point(lblLeft, 8)
+            lblHelp.Size = New Size(lblWidth, ControlSpacing)
 
-            chkIOMode.Location = New Point(lblw, lblHelp.Bottom + 5)
-            chkIOMode.Size = New Size(lblH, ControlSpacing)
+            chkIOMode.Location = New Point(lblLeft, lblHelp.Bottom + 5)
+            chkIOMode.Size = New Size(lblWidth, ControlSpacing)
 
-            lnkLblIO.Location = New Point(lblw, chkIOMode.Bottom + 3)
-            lnkLblIO.Size = New Size(lblH, ControlSpacing)
+            lnkLblIO.Location = New Point(lblLeft, chkIOMode.Bottom + 3)
+            lnkLblIO.Size = New Size(lblWidth, ControlSpacing)
 
             Dim radioHeight As Integer = Math.Floor(width * 0.075)
 
             ' Places the two radios so they end just below the preview. For example, with
             ' radioHeight 24, rdoFile starts 44 pixels above picCustom.Bottom, and rdoDirectory
             ' ends 5 pixels below it.
-            rdoFile.Location = New Point(lblw, picCustom.Bottom - (radioHeight * 2 - 4))
-            rdoFile.Size = New Size(lblH, radioHeight)
-            rdoDirectory.Location = New Point(lblw, rdoFile.Bottom + 1)
-            rdoDirectory.Size = New Size(lblH, radioHeight)
+            rdoFile.Location = New Point(lblLeft, picCustom.Bottom - (radioHeight * 2 - 4))
+            rdoFile.Size = New Size(lblWidth, radioHeight)
+            rdoDirectory.Location = New Point(lblLeft, rdoFile.Bottom + 1)
+            rdoDirectory.Size = New Size(lblWidth, radioHeight)
 
             txtFile.Location = New Point(8, picCustom.Bottom + 5)
             txtFile.Size = New Size(Math.Floor(height * 0.6), ControlHeight)
@@ -349,25 +349,25 @@ Public Class CustomScreen
                     ControlSpacing = 20
             End Select
 
-            Dim lblw As Integer = picCustom.Right + 10
+            Dim lblLeft As Integer = picCustom.Right + 10
 
-            Dim lblH As Integer = Math.Floor(width * 0.35)
+            Dim lblWidth As Integer = Math.Floor(width * 0.35)
 
-            lblHelp.Location = New Point(lblw, 8)
-            lblHelp.Size = New Size(lblH, ControlSpacing)
+            lblHelp.Location = New Point(lblLeft, 8)
+            lblHelp.Size = New Size(lblWidth, ControlSpacing)
 
-            chkIOMode.Location = New Point(lblw, lblHelp.Bottom + 5)
-            chkIOMode.Size = New Size(lblH, ControlSpacing)
+            chkIOMode.Location = New Point(lblLeft, lblHelp.Bottom + 5)
+            chkIOMode.Size = New Size(lblWidth, ControlSpacing)
 
-            lnkLblIO.Location = New Point(lblw, chkIOMode.Bottom + 3)
-            lnkLblIO.Size = New Size(lblH, ControlSpacing)
+            lnkLblIO.Location = New Point(lblLeft, chkIOMode.Bottom + 3)
+            lnkLblIO.Size = New Size(lblWidth, ControlSpacing)
 
             Dim radioHeight As Integer = Math.Floor(height * 0.075)
 
-            rdoFile.Location = New Point(lblw, picCustom.Bottom - (radioHeight * 2 - 4))
-            rdoFile.Size = New Size(lblH, radioHeight)
-            rdoDirectory.Location = New Point(lblw, rdoFile.Bottom + 1)
-            rdoDirectory.Size = New Size(lblH, radioHeight)
+            rdoFile.Location = New Point(lblLeft, picCustom.Bottom - (radioHeight * 2 - 4))
+            rdoFile.Size = New Size(lblWidth, radioHeight)
+            rdoDirectory.Location = New Point(lblLeft, rdoFile.Bottom + 1)
+            rdoDirectory.Size = New Size(lblWidth, radioHeight)
 
             txtFile.Location = New Point(8, picCustom.Bottom + 5)
             txtFile.Size = New Size(Math.Floor(width * 0.6), ControlHeight)
