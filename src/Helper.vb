@@ -66,7 +66,7 @@ Public Class Helper
         Dim splashName As String = Path.GetFileName(fname)
 
         'shrink
-        Dim bmp2 As Image = New Bitmap(fname)
+        Dim picture As Image = New Bitmap(fname)
         Dim bmp As Bitmap
 
         Dim scrnHeight As Integer = Screen.PrimaryScreen.Bounds.Height
@@ -77,14 +77,14 @@ Public Class Helper
         If Not IsSquare() Then
             If IsPortrait() Then
                 'do portrait
-                If bmp2.Width >= bmp2.Height Then
+                If picture.Width >= picture.Height Then
                     bmp = New Bitmap(scrnHeight, scrnHeight)
                 Else
                     bmp = New Bitmap(scrnWidth, scrnHeight)
                 End If
             Else
                 'do landscape
-                If bmp2.Width >= bmp2.Height Then
+                If picture.Width >= picture.Height Then
                     bmp = New Bitmap(scrnWidth, scrnWidth)
                 Else
                     bmp = New Bitmap(scrnHeight, scrnWidth)
@@ -95,10 +95,10 @@ Public Class Helper
             bmp = New Bitmap(scrnHeight, scrnHeight)
         End If
 
-        ScaleBitmap(bmp, bmp2)
+        ScaleBitmap(bmp, picture)
 
-        bmp2.Dispose()
-        bmp2 = Nothing
+        picture.Dispose()
+        picture = Nothing
 
         ' An earlier output with the same name in splashDirectory is overwritten.
         splashPath = Path.Combine(splashDirectory, CleanNameForSave(splashName) & ".png")
